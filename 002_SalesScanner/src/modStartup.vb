@@ -1,0 +1,23 @@
+Public Module modStartup
+
+    <STAThread>
+    Public Sub Main()
+
+        Try
+            Application.EnableVisualStyles()
+            ' Must run before any window is created, otherwise it throws.
+            Application.SetCompatibleTextRenderingDefault(False)
+        Catch ex As Exception
+
+        End Try
+
+        Try
+            Application.Run(New frmMain())
+        Catch ex As Exception
+
+        End Try
+
+
+    End Sub
+
+End Module
