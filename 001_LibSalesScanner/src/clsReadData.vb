@@ -1,10 +1,10 @@
 Option Compare Text
 Option Strict Off
 Option Explicit On
-Imports LibSpacejock
-Imports LibSpacejock.Compat
-Imports LibSpacejock.Globals
-Imports LibSpacejock.Globals.modGlobals
+Imports LibLorbeto
+Imports LibLorbeto.Compat
+Imports LibLorbeto.Globals
+Imports LibLorbeto.Globals.modGlobals
 Imports System.IO
 Imports VB = Microsoft.VisualBasic
 

@@ -1,4 +1,4 @@
-Imports LibSpacejock.XMLClasses
+Imports LibLorbeto.XMLClasses
 
 ''' <summary>
 ''' Record that wraps the base class's XML in REC tags.

@@ -1,6 +1,6 @@
-Imports LibSpacejock.Globals
-Imports LibSpacejock
-Imports LibSpacejock.Compat
+Imports LibLorbeto.Globals
+Imports LibLorbeto
+Imports LibLorbeto.Compat
 
 
 Public Class clsRestrictData

@@ -1,6 +1,6 @@
 Imports LibLorbeto
 
-Module modGlobalVar
+Public Module modGlobalVar
     Public PermanentDataFolder As String               ' Where the permanent data for this application is stored
     Public CacheFolder As String                       ' Folder for temporary content
     Public SETTINGS_FILE As String

@@ -1,6 +1,6 @@
 Imports LibLorbeto.Globals
 
-Module modInit
+Public Module modInit
     ''' <summary>
     ''' Must run before the loaders, since the folder and file variables are empty until set here.
     ''' Missing subfolders are created.

@@ -5,7 +5,7 @@ Imports LibLorbeto.Compat.CompatStd
 Imports LibLorbeto.Globals
 
 
-Module modSubs
+Public Module modSubs
     Private CurrInitialised As Boolean
     Private colCurrIndex As New clsCollection(Of Integer)
     ''' <summary>

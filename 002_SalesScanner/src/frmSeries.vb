@@ -1,7 +1,7 @@
-Imports LibSpacejock
-Imports LibSpacejock.Compat
-Imports LibSpacejock.SJFile
-Imports LibSpacejockWin.Globals
+Imports LibLorbeto
+Imports LibLorbeto.Compat
+Imports LibLorbeto.SJFile
+Imports LibLorbetoWin.Globals
 Imports LibSalesScanner
 
 Public Class frmSeries
