@@ -390,4 +390,59 @@ Public Class clsAds
         Return AdDate.Trim
     End Function
 
+    ''' <summary>
+    ''' Reads every &lt;currency&gt;_ADSPEND.csv and &lt;currency&gt;_BRAND.csv that ExportData wrote
+    ''' into Folder, whose lines end in the platform's newline. Each line adds its spend, in the
+    ''' file's currency, to the ASIN and date entry and to the day's entry. A file that can't be
+    ''' read is logged and skipped.
+    ''' </summary>
+    Public Sub LoadAdSpend(Folder As String)
+        Dim colFiles As New clsCollection(Of String)
+        Dim aLine() As String
+
+        colAdspendPerDateAndASIN.Clear()
+        colAdspendPerDay.Clear()
+        Globals.cFile.FillFiles(Folder, "*.csv", colFiles)
+        For Each fl As String In colFiles
+            If fl.EndsWith("_ADSPEND.csv") Or fl.EndsWith("_BRAND.csv") Then
+                Try
+                    Dim Curr As String = fl.Substring(0, fl.IndexOf("_"))
+                    GetCurrencyIndex(Curr)
+                    For Each strLine In Split(Replace(Globals.cFile.ReadAsciiForcedF(IO.Path.Combine(Folder, fl)), vbCr, ""), vbLf)
+                        aLine = Split(strLine, ",")
+                        If aLine.Length = 3 Then
+                            AddSpend(colAdspendPerDateAndASIN, MakeSpendKeyASINDATE(aLine(1), aLine(0)), aLine(1), aLine(0), Curr, CDbl(aLine(2)))
+                            AddSpend(colAdspendPerDay, MakeSpendKeyDATE(aLine(0)), "", aLine(0), Curr, CDbl(aLine(2)))
+                        End If
+                    Next
+                Catch ex As Exception
+                    Globals.cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
+                End Try
+            End If
+        Next
+    End Sub
+
+    Private Sub AddSpend(col As clsCollection(Of clsAdSpend), Key As String, ASIN As String, AdDate As String, Curr As String, Spend As Double)
+        If Not col.Contains(Key) Then
+            Dim cS As New clsAdSpend
+            cS.ASIN = ASIN.Trim
+            cS.AdDate = AdDate.Trim
+            col.Add(cS, Key, Nothing, Nothing)
+        End If
+        col.Item(Key).Spend(Curr) += Spend
+    End Sub
+
+    ''' <summary>
+    ''' Adds SpendOnDayForASIN for every day from FromDate to ToDate, both ends included.
+    ''' </summary>
+    Public Function SpendForASINTOTAL(Store As String, ASIN As String, FromDate As Date, ToDate As Date) As Double
+        Dim dbl As Double = 0
+        Dim dDay As Date = FromDate.Date
+        While dDay <= ToDate.Date
+            dbl += SpendOnDayForASIN(Store, MakeSpendKeyASINDATE(ASIN, MakeSpendKeyDATE(dDay)))
+            dDay = dDay.AddDays(1)
+        End While
+        Return dbl
+    End Function
+
 End Class

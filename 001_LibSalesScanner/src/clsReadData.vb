@@ -469,7 +469,7 @@ Public Class clsReadData
                     strFileToLoad = Path.Combine(CacheFolder, cFile.FileOnly(strFileLoaded) & ".cache")
                     If Not cFile.FileExists(strFileToLoad) Then
                         NewImport = True
-                    ElseIf cFile.FileDate(strFileToLoad) < cFile.FileDate(strFileLoaded) Then
+                    ElseIf cFile.FileDate(strFileToLoad) < cFile.FileDate(strT) Then
                         NewImport = True
                     End If
                     If NewImport Then

@@ -98,8 +98,9 @@ Public Class clsXLSX
                     End Try
 
                 Next
-                ' Each row ends with a trailing delimiter.
-                sData.AppendLine()
+                ' Each row ends with a trailing delimiter and CRLF on every platform, since readers
+                ' such as clsAds.ProcessFile split on CRLF.
+                sData.Append(vbCrLf)
             Next row
             cFile.WriteAsciiForced(CSVFile, sData.ToString)
             Return True

@@ -24,7 +24,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub QuitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub QuitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitToolStripMenuItem.Click
 
         Me.Close()
 
@@ -201,7 +201,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub TimerUpdate_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub TimerUpdate_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TimerUpdate.Tick
 
         Try
             ' The timer is disabled before anything else, so the tick acts once even if the check
@@ -262,19 +262,19 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub CheckForUpdateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckForUpdateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForUpdateToolStripMenuItem.Click
 
         CheckForUpdate(False, False)
 
     End Sub
 
-    Private Sub CheckForBetaVersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckForBetaVersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForBetaVersionToolStripMenuItem.Click
 
         CheckForUpdate(False, True)
 
     End Sub
 
-    Private Sub ViewLogFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ViewLogFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewLogFileToolStripMenuItem.Click
 
         ' Pending actions are flushed first so the opened log includes the current session.
         cLog.WriteActionsToLog(vbCrLf)
@@ -282,7 +282,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
 
         Dim f As New LibLorbetoWin.frmAbout
         f.ChangeDonateToRegister(Replace("http://www.software-maker.example/SalesScanner_Register.html", "PROG", ProgName), ProgName)
@@ -290,7 +290,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub NotifyUpdate_BalloonTipClicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NotifyUpdate_BalloonTipClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles NotifyUpdate.BalloonTipClicked
 
         NotifyUpdate.Visible = False
         CheckForUpdate(False, False)

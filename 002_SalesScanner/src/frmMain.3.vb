@@ -282,7 +282,7 @@ Partial Public Class frmMain
         FillListWithCollection(ListDailyAverage, colASINs)
     End Sub
 
-    Private Sub ListBooks_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListAvgUnits.ColumnClick, ListKENPMoves.ColumnClick
+    Private Sub ListBooks_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListAvgUnits.ColumnClick, ListKENPMoves.ColumnClick, ListCommon.ColumnClick, ListDailyAverage.ColumnClick
         Dim lstCurrent As ListView
         lstCurrent = CType(sender, ListView)
 
@@ -405,7 +405,7 @@ Partial Public Class frmMain
         MsgBox("You can double-click an ebook in the list (KDP only) To open the store page. Disclaimer: I've attached my affiliate code to the link. Any funds raised are often used to buy ebooks and programming manuals.")
     End Sub
 
-    Private Sub EditASINTableToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub EditASINTableToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EditASINTableToolStripMenuItem.Click
         If cFile.FileExists(ASIN_TABLE_FILE) = False Then
             ' Written only when the file is missing, so the user's entries are kept.
             cFile.WriteTextFile(ASIN_TABLE_FILE, "# The format is Amazon ASIN, Other Store ID" & vbCrLf & "# (with a comma between each one and a return at the end of each line)", False)
@@ -673,7 +673,7 @@ Partial Public Class frmMain
         End If
     End Function
 
-    Private Sub TimerScan_Tick(sender As Object, e As EventArgs)
+    Private Sub TimerScan_Tick(sender As Object, e As EventArgs) Handles TimerScan.Tick
         ScanDaily(False)
     End Sub
 #End Region

@@ -90,13 +90,13 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub cmdScan_Click(sender As Object, e As EventArgs)
+    Private Sub cmdScan_Click(sender As Object, e As EventArgs) Handles cmdScan.Click
 
         ScanDaily(True)
 
     End Sub
 
-    Private Sub SettingsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SettingsToolStripMenuItem.Click
 
         Dim frmSet As New frmSettings
 
@@ -163,7 +163,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub RegisterToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RegisterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RegisterToolStripMenuItem.Click
 
         ' Captured before the dialog so the thank-you message appears only on a new registration.
         Dim wasReg As Boolean = modGlobalVar.Registered
@@ -183,7 +183,10 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ListToday_DoubleClick(sender As Object, e As EventArgs)
+    Private Sub ListToday_DoubleClick(sender As Object, e As EventArgs) Handles ListCommon.DoubleClick
+
+        ' Opens the focused row's store page, as View on US does.
+        OpenStorePage(OpenOnAmazoncomToolStripMenuItem, "www.amazon.com")
 
     End Sub
 
@@ -341,7 +344,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub ListToday_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListToday_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListCommon.SelectedIndexChanged
 
 
         If ListCommon.FocusedItem Is Nothing Then
@@ -561,7 +564,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
 
         tssBreakdown.Text = ""
 
@@ -681,7 +684,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub ListDailySales_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListDailySales_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListDailyAverage.SelectedIndexChanged
 
     End Sub
 End Class

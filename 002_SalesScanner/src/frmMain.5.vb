@@ -83,7 +83,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub lstSeries_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub lstSeries_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSeries.SelectedIndexChanged
         ' Expects a selected clsSet item; with no selection the loop below would fail.
         Dim clsSet As clsSet = lstSeries.SelectedItem
         ' Cleared first so books from the previously chosen series do not remain.
@@ -93,7 +93,7 @@ Partial Public Class frmMain
         Next
     End Sub
 
-    Private Sub lstBoxSets_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub lstBoxSets_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstBoxSets.SelectedIndexChanged
         Dim clsSet As clsSet = lstBoxSets.SelectedItem
         ' Cleared first so books from the previously chosen box set do not remain.
         lstBooksInSet.Items.Clear()
