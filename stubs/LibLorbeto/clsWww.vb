@@ -77,10 +77,7 @@ Namespace LibLorbetoWin
         Catch ex As Exception
         End Try
         If MsgBox(VersionString & " is available." & vbCrLf & vbCrLf & details & vbCrLf & vbCrLf &
-                  "Fetch it now? It will be run when the program closes.", MsgBoxStyle.YesNo, "Update") <> MsgBoxResult.Yes Then
-          RaiseEvent Status("Update not fetched.")
-          Exit Sub
-        End If
+                  "Fetch it now? It will be run when the program closes.", MsgBoxStyle.YesNo, "Update") <> MsgBoxResult.Yes Then Exit Sub
         Dim dest As String = Path.Combine(SaveToFolder, UpdateFilename)
         Globals.cFile.MkMissingDir(SaveToFolder)
         If IsWeb(VersionLink) Then
