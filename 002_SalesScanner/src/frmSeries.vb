@@ -111,7 +111,7 @@ Public Class frmSeries
         For Each b As clsBook In ListAll.SelectedItems
             blnExists = False
             For Each c In arr
-                If c.ToLower = b.UniversalAsin Then
+                If c.ToLower = b.UniversalAsin.ToLower Then
                     blnExists = True
                 End If
             Next
@@ -274,7 +274,9 @@ Public Class frmSeries
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
-        ' Hide keeps this form instance alive rather than disposing it.
+        ' Hide keeps this form instance alive rather than disposing it. The result ends the modal
+        ' loop first, as frmSettings does, so the main window is enabled again under Mono too.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 

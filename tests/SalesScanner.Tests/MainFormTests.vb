@@ -196,6 +196,23 @@ Public Class MainFormTests
         Assert.Equal("Scan complete", F.tsbStatus.Text)
     End Sub
 
+    <Fact>
+    Public Sub EditSeries_AddsEachBookOnceAndGroupsTheSeries()
+        Start()
+        Dim Series As String = Path.Combine(DataPath, "Series", "Saga.txt")
+        File.WriteAllText(Series, "B0TEST0001" & vbCrLf)
+        WhenShown(Of frmSeries)(Sub(d)
+                                    For Each strAsin As String In {"B0TEST0001", "B0TEST0002"}
+                                        d.ListAll.SelectedItem = d.ListAll.Items.Cast(Of clsBook).First(Function(b) b.ASIN = strAsin)
+                                        d.cmdAddToSeries.PerformClick()
+                                    Next
+                                    d.cmdOK.PerformClick()
+                                End Sub)
+        F.EditSeriesToolStripMenuItem.PerformClick()
+        Assert.Equal({"B0TEST0001", "B0TEST0002"}, File.ReadAllLines(Series).Where(Function(l) l <> ""))
+        Assert.Equal("$17.50", Cell(F.ListCommon, "Saga", 4))
+    End Sub
+
     ''' <summary>The Sell Through and Daily Avg tabs are hidden unregistered; their code is tried here.</summary>
     <Fact>
     Public Sub BehindTheLicenceCheck_SellThroughAndDailyAverageFill()
