@@ -218,6 +218,8 @@ Public Class MainFormTests
     Public Sub BehindTheLicenceCheck_SellThroughAndDailyAverageFill()
         Directory.CreateDirectory(Path.Combine(DataPath, "ReadThrough"))
         File.WriteAllText(Path.Combine(DataPath, "ReadThrough", "Saga.txt"), "B0TEST0001" & vbCrLf & "B0TEST0002" & vbCrLf)
+        Directory.CreateDirectory(Path.Combine(DataPath, "BoxSets"))
+        File.WriteAllText(Path.Combine(DataPath, "BoxSets", "B0BOXSET01.txt"), "B0TEST0002" & vbCrLf & "B0TEST0003" & vbCrLf)
         Start()
         Dim Refill As MethodInfo = GetType(frmMain).GetMethod("Refill", BindingFlags.Instance Or BindingFlags.NonPublic)
         Dim Tab As FieldInfo = GetType(frmMain).GetField("SelectedTab", BindingFlags.Instance Or BindingFlags.NonPublic)
@@ -227,6 +229,7 @@ Public Class MainFormTests
         ' Beta's 1 unit over Alpha's 15 in the last 30 days.
         Assert.Equal({"Saga", "1. Alpha Book", "2. Beta Book (6.67%)"}, F.lstSellThrough.Items.Cast(Of String))
         Assert.Equal({"B0TEST0001", "B0TEST0002"}, F.lstBooksInSeries.Items.Cast(Of String))
+        Assert.Equal({"B0TEST0002", "B0TEST0003"}, F.lstBooksInSet.Items.Cast(Of String))
 
         Tab.SetValue(F, frmMain.Tabs.DailyAvg)
         Refill.Invoke(F, Nothing)
