@@ -411,8 +411,9 @@ Public Class clsAds
                     For Each strLine In Split(Replace(Globals.cFile.ReadAsciiForcedF(IO.Path.Combine(Folder, fl)), vbCr, ""), vbLf)
                         aLine = Split(strLine, ",")
                         If aLine.Length = 3 Then
-                            AddSpend(colAdspendPerDateAndASIN, MakeSpendKeyASINDATE(aLine(1), aLine(0)), aLine(1), aLine(0), Curr, CDbl(aLine(2)))
-                            AddSpend(colAdspendPerDay, MakeSpendKeyDATE(aLine(0)), "", aLine(0), Curr, CDbl(aLine(2)))
+                            Dim dblSpend As Double = CDbl(aLine(2))
+                            AddSpend(colAdspendPerDateAndASIN, MakeSpendKeyASINDATE(aLine(1), aLine(0)), aLine(1), aLine(0), Curr, dblSpend)
+                            AddSpend(colAdspendPerDay, MakeSpendKeyDATE(aLine(0)), "", aLine(0), Curr, dblSpend)
                         End If
                     Next
                 Catch ex As Exception
