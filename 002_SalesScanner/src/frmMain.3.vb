@@ -257,7 +257,7 @@ Partial Public Class frmMain
                     If tsAdDays.Days >= 1 Then
                         ' Sub-item 4, the royalty, per day since the first sale, times 7: $700 over
                         ' 70 days gives 70 a week.
-                        Dim sngAvgWeekly As Single = CSng(CDbl(Replace(itemX.SubItems(4).Text, "$", "")) / tsAdDays.Days) * 7
+                        Dim sngAvgWeekly As Single = CSng(ToDbl(Replace(itemX.SubItems(4).Text, "$", "")) / tsAdDays.Days) * 7
                         ' The rate column is only added above 1, so rows can end up with different
                         ' sub-item counts.
                         If sngAvgWeekly > 1 Then

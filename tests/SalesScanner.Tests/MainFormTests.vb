@@ -134,9 +134,12 @@ Public Class MainFormTests
         Assert.Equal(CStr(Date.Today.AddDays(-1)), Cell(F.ListAll, "B0TEST0001", 9))
 
         Dim Google As String = "Transaction Date,Title,Primary ISBN,Qty,Country of Sale,Payment Amount,Payment Currency" & vbCrLf
-        File.WriteAllText(Path.Combine(Import, "GoogleSalesTransactionReport_1.csv"), Google & Today & ",Gamma Book,9781000000001,1,US,4.00,USD" & vbCrLf)
+        File.WriteAllText(Path.Combine(Import, "GoogleSalesTransactionReport_1.csv"), Google & Today & ",Gamma Book,9781000000001,1,US,4.00,USD" & vbCrLf &
+                          Yesterday & ",Free Book,9780000000000,1,US,0.00,USD" & vbCrLf)
         F.cmdScan.PerformClick()
         Assert.Equal("Gamma Book", Cell(F.ListAll, "9781000000001", 1))
+        ' Sorted after a book whose royalty reads "-".
+        Assert.Equal(CStr(Date.Today), Cell(F.ListAll, "9781000000001", 9))
 
         File.WriteAllText(Path.Combine(Import, "GoogleSalesTransactionReport_2.csv"), Google & Today & ",Delta Book,9781000000002,1,US,4.00,USD" & vbCrLf)
         File.SetLastWriteTime(Path.Combine(Import, "GoogleSalesTransactionReport_2.csv"), Date.Now.AddMinutes(1))
