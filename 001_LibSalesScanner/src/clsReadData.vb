@@ -543,8 +543,8 @@ Public Class clsReadData
     ''' <summary>
     ''' Reads one Smashwords file per year, identified by "&lt;year&gt;-generated", starting at the
     ''' current year and going back. One missing year is skipped. The loop ends when a year and the
-    ''' year before it are both missing. Because the list is cleared first and a report is added
-    ''' only when its file is newer or forced, an unforced call holds only the years that changed.
+    ''' year before it are both missing. A forced call clears the list and reads every year again;
+    ''' an unforced one keeps the years already read and replaces a year whose file is newer.
     ''' </summary>
     Public Function LoadSmashwordsData(Force As Boolean) As Boolean
         Dim strFileLoaded As String = ""
@@ -557,7 +557,7 @@ Public Class clsReadData
         YearTracker = dt.Year
 
         RetStr = ""
-        colSmashwordsReports.Clear()
+        If Force Then colSmashwordsReports.Clear()
         Try
             Do
                 cSWFiles.Clear()
@@ -583,7 +583,8 @@ Public Class clsReadData
                         colLatestSWFileDate.Remove(YearTracker.ToString)
                         colLatestSWFileDate.Add(cFile.FileDate(strT), YearTracker.ToString)
                         cFile.LoadTextFile(strT, RetStr)
-                        colSmashwordsReports.Add(RetStr)
+                        If colSmashwordsReports.Contains(YearTracker.ToString) Then colSmashwordsReports.Remove(YearTracker.ToString)
+                        colSmashwordsReports.Add(RetStr, YearTracker.ToString)
                         _LastScan = Date.Now
                     End If
                 End If

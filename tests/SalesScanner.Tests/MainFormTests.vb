@@ -129,6 +129,9 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub TabsScanAndTimers_RefillAndRescan()
+        Dim Smashwords As String = Path.Combine(Import, "salesReport-" & Date.Today.Year & "-generated.xls")
+        Dim SWHeader As String = String.Join(vbTab, "Date", "Title", "SW ID", "Retailer", "Units", "Net to Author", "Currency") & vbCrLf
+        File.WriteAllText(Smashwords, SWHeader & String.Join(vbTab, Today, "Epsilon Book", "555555", "Apple", "3", "6.00", "USD") & vbCrLf)
         Start()
         F.TabControl1.SelectedTab = F.tpAllData
         Assert.Equal(CStr(Date.Today.AddDays(-1)), Cell(F.ListAll, "B0TEST0001", 9))
@@ -145,6 +148,12 @@ Public Class MainFormTests
         File.SetLastWriteTime(Path.Combine(Import, "GoogleSalesTransactionReport_2.csv"), Date.Now.AddMinutes(1))
         Raise(F.TimerScan, "OnTick", EventArgs.Empty)
         Assert.Equal("Delta Book", Cell(F.ListAll, "9781000000002", 1))
+        Assert.Equal("3", Cell(F.ListAll, "555555", 2))
+        File.WriteAllText(Smashwords, SWHeader & String.Join(vbTab, Today, "Epsilon Book", "555555", "Apple", "4", "8.00", "USD") & vbCrLf)
+        File.SetLastWriteTime(Smashwords, Date.Now.AddMinutes(2))
+        File.SetLastWriteTime(Path.Combine(Import, "GoogleSalesTransactionReport_2.csv"), Date.Now.AddMinutes(2))
+        Raise(F.TimerScan, "OnTick", EventArgs.Empty)
+        Assert.Equal("4", Cell(F.ListAll, "555555", 2))
 
         cSettings.sSet("NoAutoCheck", False)
         Directory.CreateDirectory(Path.Combine(DataPath, "Updates"))
