@@ -80,11 +80,11 @@ Public Class clsRestrictData
 
 
     ''' <summary>
-    ''' Counts every sale dated on or after SalesDate minus 7 days. There is no upper bound, so
-    ''' later dates count too.
+    ''' Counts the seven days that end on SalesDate: SalesDate minus 6 to SalesDate, both
+    ''' included.
     ''' </summary>
     Public Function SevenDays(SalesDate As Date, cFilters As clsStoreFilter) As List(Of clsBook)
-        Return SumSince(cBooks.colBooks, SalesDate.AddDays(-7), cFilters)
+        Return SumBetween(cBooks.colBooks, SalesDate.AddDays(-6), SalesDate, cFilters)
     End Function
 
     ''' <summary>

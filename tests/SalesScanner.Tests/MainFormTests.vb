@@ -120,6 +120,8 @@ Public Class MainFormTests
 
         F.TabControl1.SelectedTab = F.tpSevenDays
         Assert.Equal("$3", Cell(F.ListCommon, "B0TEST0001", 9))
+        ' Yesterday's 12 units, not today's 3.
+        Assert.Equal("12", Cell(F.ListCommon, "B0TEST0001", 2))
         F.TabControl1.SelectedTab = F.tp30Days
         Assert.Equal("$7.1", Cell(F.ListCommon, "B0TEST0001", 9))
         F.cmbMarket.Text = "uk"
