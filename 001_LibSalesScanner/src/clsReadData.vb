@@ -343,6 +343,7 @@ Public Class clsReadData
 
         colHistoricalEbook.Clear()
         colHistoricalPaperback.Clear()
+        colHistoricalHardback.Clear()
         colHistoricalKENP.Clear()
 
         Try
@@ -415,8 +416,8 @@ Public Class clsReadData
                         End If
                     End If
 
-                    ' Cached sheets that are missing are skipped without error. Only ebook, KENP
-                    ' and paperback data are added to the history here.
+                    ' Cached sheets that are missing are skipped without error. Ebook, KENP,
+                    ' paperback and hardback data are added to the history here.
                     strFileToLoad = Path.Combine(CacheFolder, cFile.FileOnly(strFileLoaded) & ".ebk.cache")
                     If cFile.LoadTextFile(strFileToLoad, RetStr) Then
                         colHistoricalEbook.Add(RetStr, strReporting)
@@ -428,6 +429,10 @@ Public Class clsReadData
                     strFileToLoad = Path.Combine(CacheFolder, cFile.FileOnly(strFileLoaded) & ".pbk.cache")
                     If cFile.LoadTextFile(Path.Combine(strExportFolder, strFileToLoad), RetStr) Then
                         colHistoricalPaperback.Add(RetStr, strReporting)
+                    End If
+                    strFileToLoad = Path.Combine(CacheFolder, cFile.FileOnly(strFileLoaded) & ".hbk.cache")
+                    If cFile.LoadTextFile(Path.Combine(strExportFolder, strFileToLoad), RetStr) Then
+                        colHistoricalHardback.Add(RetStr, strReporting)
                     End If
 
                     ' Steps back after a hit. The loop runs until a month and the one before it

@@ -129,15 +129,17 @@ Public Class BooksTests
         Dim Month2 As Date = Month1.AddMonths(-1)
         PutXlsx("KDP Prior Month Royalties-" & Month1.ToString("yyyy-MM") & ".xlsx",
             "eBook Royalty", "Royalty Date|Title|ASIN|Marketplace|Net Units Sold|Royalty|Currency" & vbLf & Month1.AddDays(9).ToString("yyyy-MM-dd") & "|Alpha|B0AAAAAAA1|Amazon.ca|#2|#4|USD",
+            "Hardback Royalty", "Royalty Date|Title|ASIN|Marketplace|Net Units Sold|Royalty|Currency" & vbLf & Month1.AddDays(5).ToString("yyyy-MM-dd") & "|Alpha HB|9780000000028|Amazon.com|#3|#9|USD",
             "KENP Read", "Date|Title|ASIN|Marketplace|Kindle Edition Normalized Pages (KENP) Read" & vbLf & Month1.AddDays(3).ToString("yyyy-MM-dd") & "|Alpha|B0AAAAAAA1|Amazon.ca|#500")
         Put("import/sales_invoice_PUB_" & Month2.ToString("yyyy-MM") & "_1.csv", "Period|eISBN|Title|Country|Units|Net Due|Currency" & vbCrLf &
             "x|9783333333333|Alpha|CA|2|3.00|USD" & vbCrLf & "x|9784444444444|Beta|GB|1|1.50|USD")
         ScanAndBuild()
 
         Assert.Equal(0, cBooks.colBooks.Count)
-        Assert.Equal(3, cBooks.CombinedBooks.Count)
+        Assert.Equal(4, cBooks.CombinedBooks.Count)
         Assert.Empty(cRestrict.ThirtyDays(Date.Today, Stores("KDPHist,Kobo")))
-        Dim Hist As clsBook = cRestrict.PrevMonth(Date.Today, Stores("KDPHist")).Single
+        Assert.Equal(3, cRestrict.PrevMonth(Date.Today, Stores("KDPHist")).Single(Function(b) b.ASIN = "9780000000028").UnitsSold("US"))
+        Dim Hist As clsBook = cRestrict.PrevMonth(Date.Today, Stores("KDPHist")).Single(Function(b) b.ASIN = "B0AAAAAAA1")
         Assert.Equal(4.0, Hist.RoyaltyUSD("CA"), 6)
         Assert.Equal(500, Hist.PageReads("CA"))
         Assert.Equal("4.50/3/0/0", Totals(cRestrict.Custom(Stores("Kobo"), Month2, Month2)))
