@@ -33,12 +33,12 @@ Public Class clsRestrictData
                         cb.Title = B.Title
                         colRestricted.Add(cb, strASIN)
                     End If
-                    ' Trim to the chosen market before merging, so only that market's figures are
-                    ' summed.
-                    If cFilters.UseMarketFilter = True Then
-                        B.RemoveCodesExcept(cFilters.MarketFilter)
-                    End If
                     Me.AddSecondToFirst(cb, B)
+                    ' The day's total, not the shared record B, is trimmed to the chosen market,
+                    ' so only that market's figures are kept and B keeps every store.
+                    If cFilters.UseMarketFilter = True Then
+                        cb.RemoveCodesExcept(cFilters.MarketFilter)
+                    End If
                 End If
             End If
         Next

@@ -165,6 +165,19 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub MarketBox_NarrowsDayTab_EmptiedAgainShowsEveryStore()
+        Start()
+        F.cmbMarket.Text = "uk"
+        F.TabControl1.SelectedTab = F.tpSevenDays
+        F.TabControl1.SelectedTab = F.tpToday
+        Assert.Equal("1", Cell(F.ListCommon, "B0TEST0001", 2))
+        F.cmbMarket.Text = ""
+        F.TabControl1.SelectedTab = F.tpSevenDays
+        F.TabControl1.SelectedTab = F.tpToday
+        Assert.Equal("3", Cell(F.ListCommon, "B0TEST0001", 2))
+    End Sub
+
+    <Fact>
     Public Sub ListEvents_SortByAmountShowBreakdownAndOpenStorePage()
         Start()
         Raise(F.ListCommon, "OnColumnClick", New ColumnClickEventArgs(4))
