@@ -26,19 +26,26 @@ Public Class BooksTests
         File.WriteAllText(strFile, Text.Replace("|", ","))
     End Sub
 
-    ''' <summary>Sheets alternate name and rows ("|" between cells, LF between rows); "#" marks a number.</summary>
+    ''' <summary>
+    ''' Sheets alternate name and rows ("|" between cells, LF between rows); "#" marks a number, "£"
+    ''' and "€" a number in that currency's format.
+    ''' </summary>
     Private Sub PutXlsx(Name As String, ParamArray Sheets As String())
         Directory.CreateDirectory(Path.Combine(Root, "import"))
         Using doc = SpreadsheetDocument.Create(Path.Combine(Root, "import", Name), SpreadsheetDocumentType.Workbook)
             Dim wb = doc.AddWorkbookPart()
             wb.Workbook = New Workbook(New Sheets())
+            wb.AddNewPart(Of WorkbookStylesPart)().Stylesheet = New Stylesheet(
+                New NumberingFormats(New NumberingFormat With {.NumberFormatId = 164UI, .FormatCode = "[$£-809]#,##0.00"}, New NumberingFormat With {.NumberFormatId = 165UI, .FormatCode = "[$€-1809]#,##0.00"}),
+                New Fonts(New Font()), New Fills(New Fill()), New Borders(New Border()),
+                New CellFormats(New CellFormat(), New CellFormat With {.NumberFormatId = 164UI, .ApplyNumberFormat = True}, New CellFormat With {.NumberFormatId = 165UI, .ApplyNumberFormat = True}))
             For s As Integer = 0 To Sheets.Length - 1 Step 2
                 Dim data As New SheetData()
                 For Each strRow As String In Sheets(s + 1).Split(ChrW(10))
                     Dim r As New Row()
                     For Each v As String In strRow.Split("|"c)
-                        If v.StartsWith("#") Then
-                            r.Append(New Cell(New CellValue(v.Substring(1))) With {.DataType = CellValues.Number})
+                        If "#£€".Contains(v.FirstOrDefault) Then
+                            r.Append(New Cell(New CellValue(v.Substring(1))) With {.DataType = CellValues.Number, .StyleIndex = CUInt("#£€".IndexOf(v(0)))})
                         Else
                             r.Append(New Cell(New InlineString(New DocumentFormat.OpenXml.Spreadsheet.Text(v))) With {.DataType = CellValues.InlineString})
                         End If
@@ -145,6 +152,18 @@ Public Class BooksTests
         Assert.Equal("4.50/3/0/0", Totals(cRestrict.Custom(Stores("Kobo"), Month2, Month2)))
         Assert.Equal(1, cRestrict.AllTime(Stores("Kobo")).Single(Function(b) b.ASIN = "9784444444444").UnitsSold("UK"))
         Assert.Equal(Month2, cBooks.OldestDate)
+    End Sub
+
+    <Fact>
+    Public Sub XlsConvertToCSV_WritesEachSheet_PoundAndEuroCellsInUSD()
+        Put("data/SalesScanner.ini", "[Settings]" & vbCrLf & "GBP=1.5" & vbCrLf & "EUR=1.25" & vbCrLf)
+        PutXlsx("Workbook.xlsx", "Royalty Sheet", "Pounds|Euros|Plain" & vbLf & "£10|€4|#7")
+        modInit.InitSalesScanner(Path.Combine(Root, "data"))
+        cSettings.LoadSettings(SETTINGS_FILE)
+        modInit.LoadCurrencies()
+
+        Assert.True(New clsXLS().ConvertToCSV(Root, Path.Combine(Root, "import", "Workbook.xlsx")))
+        Assert.Equal({"Pounds;Euros;Plain;", "15;5;7;"}, File.ReadAllLines(Path.Combine(Root, "EXP_RoyaltySheet.csv")))
     End Sub
 
     <Fact>
