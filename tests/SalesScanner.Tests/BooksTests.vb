@@ -59,11 +59,17 @@ Public Class BooksTests
         End Using
     End Sub
 
-    Private Sub ScanAndBuild()
+    ''' <summary>The data folder under Root, with its settings and currency rates loaded.</summary>
+    Private Function InitDataFolder() As String
         Dim strData As String = Path.Combine(Root, "data")
         modInit.InitSalesScanner(strData)
         cSettings.LoadSettings(SETTINGS_FILE)
         modInit.LoadCurrencies()
+        Return strData
+    End Function
+
+    Private Sub ScanAndBuild()
+        Dim strData As String = InitDataFolder()
         cScan.Init(Path.Combine(Root, "import"), "KDP Sales Dashboard", "salesReport-", "report", "GoogleSalesTransactionReport", "royalty_details_")
         cScan.Scan(True, strData)
         cBooks.BuildData()
@@ -158,9 +164,7 @@ Public Class BooksTests
     Public Sub XlsConvertToCSV_WritesEachSheet_PoundAndEuroCellsInUSD()
         Put("data/SalesScanner.ini", "[Settings]" & vbCrLf & "GBP=1.5" & vbCrLf & "EUR=1.25" & vbCrLf)
         PutXlsx("Workbook.xlsx", "Royalty Sheet", "Pounds|Euros|Plain" & vbLf & "£10|€4|#7")
-        modInit.InitSalesScanner(Path.Combine(Root, "data"))
-        cSettings.LoadSettings(SETTINGS_FILE)
-        modInit.LoadCurrencies()
+        InitDataFolder()
 
         Assert.True(New clsXLS().ConvertToCSV(Root, Path.Combine(Root, "import", "Workbook.xlsx")))
         Assert.Equal({"Pounds;Euros;Plain;", "15;5;7;"}, File.ReadAllLines(Path.Combine(Root, "EXP_RoyaltySheet.csv")))
