@@ -107,7 +107,7 @@ Public Class clsBook
     ''' </summary>
     Sub SetActualKENPRoyaltyUSD(StoreCode As String, KENP As Double)
         Dim Store As clsStoreSales = ExistingOrAdd(StoreCode)
-        Store.UseEstimatedKENP = True
+        Store.UseEstimatedKENP = False
         Store.KURoyaltyUSD = KENP
     End Sub
 
@@ -338,7 +338,7 @@ Public Class clsBook
                 str = colSeriesNames.Item(UniversalAsin)
                 ' Trailing digits are stripped to drop the series number, so "Saga 12" gives "Saga
                 ' " with its space kept.
-                While IsNumeric(str.Substring(str.Length - 1, 1))
+                While str.Length > 0 AndAlso IsNumeric(str.Substring(str.Length - 1, 1))
                     str = str.Substring(0, str.Length - 1)
                 End While
                 Return str

@@ -278,7 +278,7 @@ Public Class clsReadData
             If LoadGoogleDataNew(Force, strDataPath) Then
                 Reloaded = True
             End If
-            ' LoadSmashwordsData returns False on every path, so this call never sets Reloaded.
+            ' LoadSmashwordsData returns True when a year's report was read anew.
             If LoadSmashwordsData(Force) Then
                 Reloaded = True
             End If
@@ -562,6 +562,7 @@ Public Class clsReadData
         YearTracker = dt.Year
 
         RetStr = ""
+        LoadSmashwordsData = False
         If Force Then colSmashwordsReports.Clear()
         Try
             Do
@@ -591,6 +592,7 @@ Public Class clsReadData
                         If colSmashwordsReports.Contains(YearTracker.ToString) Then colSmashwordsReports.Remove(YearTracker.ToString)
                         colSmashwordsReports.Add(RetStr, YearTracker.ToString)
                         _LastScan = Date.Now
+                        LoadSmashwordsData = True
                     End If
                 End If
                 YearTracker = YearTracker - 1
@@ -600,7 +602,6 @@ Public Class clsReadData
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
 
-        LoadSmashwordsData = False
     End Function
 
     ''' <summary>

@@ -28,38 +28,39 @@ Public Class clsXLS
 
             ' All sheets are read into memory before any CSV is written, so an error while reading
             ' writes no files.
-            Dim reader As IExcelDataReader = ExcelDataReader.ExcelReaderFactory.CreateReader(IO.File.Open(XLFile, IO.FileMode.Open, IO.FileAccess.Read))
-            Dim Cell As New clsCell
-            Dim Row As clsRow
-            Dim Sheet As clsSheet
+            Using reader As IExcelDataReader = ExcelDataReader.ExcelReaderFactory.CreateReader(IO.File.Open(XLFile, IO.FileMode.Open, IO.FileAccess.Read))
+                Dim Cell As New clsCell
+                Dim Row As clsRow
+                Dim Sheet As clsSheet
 
-            Dim AllSheets As New clsCollection(Of clsSheet)
+                Dim AllSheets As New clsCollection(Of clsSheet)
 
-            ' The first sheet is read before NextResult is called; NextResult then moves on to
-            ' each following sheet.
-            Do
-                Sheet = New clsSheet
-                Sheet.Title = reader.Name
+                ' The first sheet is read before NextResult is called; NextResult then moves on to
+                ' each following sheet.
+                Do
+                    Sheet = New clsSheet
+                    Sheet.Title = reader.Name
 
-                While reader.Read()
-                    Row = New clsRow
-                    For i = 0 To reader.FieldCount - 1
-                        Cell = New clsCell()
-                        ' The number format is kept because the currency symbol in it is the only
-                        ' sign of which currency a cell holds.
-                        Cell.Format = reader.GetNumberFormatString(i)
-                        Cell.Value = reader.GetValue(i)
-                        Call Row.Add(Cell)
-                    Next
-                    Call Sheet.Add(Row)
-                End While
-                Call AllSheets.Add(Sheet)
-            Loop While reader.NextResult()
-            If SheetsToCSV(strExportFolder, AllSheets) Then
-                Return True
-            Else
-                Return False
-            End If
+                    While reader.Read()
+                        Row = New clsRow
+                        For i = 0 To reader.FieldCount - 1
+                            Cell = New clsCell()
+                            ' The number format is kept because the currency symbol in it is the only
+                            ' sign of which currency a cell holds.
+                            Cell.Format = reader.GetNumberFormatString(i)
+                            Cell.Value = reader.GetValue(i)
+                            Call Row.Add(Cell)
+                        Next
+                        Call Sheet.Add(Row)
+                    End While
+                    Call AllSheets.Add(Sheet)
+                Loop While reader.NextResult()
+                If SheetsToCSV(strExportFolder, AllSheets) Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
             Return False

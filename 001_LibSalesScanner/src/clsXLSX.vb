@@ -33,19 +33,20 @@ Public Class clsXLSX
             End If
 
             ' Opened read-only; the second argument is the editable flag.
-            Dim SS As SpreadsheetDocument = SpreadsheetDocument.Open(strXLFile, False)
-            For Each Sheet As Sheet In SS.WorkbookPart.Workbook.Sheets
-                colSheetnames.Add(Sheet.Name.ToString)
-                ExportedCSVfile = IO.Path.Combine(strExportFolder, "EXP_" & Replace(Sheet.Name, " ", "") & ".csv")
-                ' A sheet that fails is logged and skipped, and the loop goes on. Only sheets that
-                ' succeed appear in colExportedCSVs.
-                If Not SheetToCSV(SS, Sheet, ExportedCSVfile) Then
-                    cLog.AddAction("Unable to export " & Sheet.Name.ToString, Reflection.MethodBase.GetCurrentMethod)
+            Using SS As SpreadsheetDocument = SpreadsheetDocument.Open(strXLFile, False)
+                For Each Sheet As Sheet In SS.WorkbookPart.Workbook.Sheets
+                    colSheetnames.Add(Sheet.Name.ToString)
+                    ExportedCSVfile = IO.Path.Combine(strExportFolder, "EXP_" & Replace(Sheet.Name, " ", "") & ".csv")
+                    ' A sheet that fails is logged and skipped, and the loop goes on. Only sheets that
+                    ' succeed appear in colExportedCSVs.
+                    If Not SheetToCSV(SS, Sheet, ExportedCSVfile) Then
+                        cLog.AddAction("Unable to export " & Sheet.Name.ToString, Reflection.MethodBase.GetCurrentMethod)
 
-                Else
-                    colExportedCSVs.Add(ExportedCSVfile)
-                End If
-            Next
+                    Else
+                        colExportedCSVs.Add(ExportedCSVfile)
+                    End If
+                Next
+            End Using
             ' True means the workbook was opened and walked, not that every sheet was exported.
             Return True
         Catch ex As Exception
@@ -70,7 +71,7 @@ Public Class clsXLSX
                         If cell IsNot Nothing Then
 
                             If cell.DataType Is Nothing Then
-                                strCellValue = ""
+                                strCellValue = GetCellValue(SS, cell)
                             ElseIf cell.DataType.ToString = "s" Or cell.DataType.ToString = "inlineStr" Then
                                 strCellValue = GetCellValue(SS, cell)
                             ElseIf cell.DataType.ToString = "n" Then

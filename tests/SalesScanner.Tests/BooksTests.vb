@@ -27,8 +27,9 @@ Public Class BooksTests
     End Sub
 
     ''' <summary>
-    ''' Sheets alternate name and rows ("|" between cells, LF between rows); "#" marks a number, "£"
-    ''' and "€" a number in that currency's format.
+    ''' Sheets alternate name and rows ("|" between cells, LF between rows); "#" marks a number, "="
+    ''' a number with no type (as spreadsheet programs write it), "£" and "€" a number in that
+    ''' currency's format.
     ''' </summary>
     Private Sub PutXlsx(Name As String, ParamArray Sheets As String())
         Directory.CreateDirectory(Path.Combine(Root, "import"))
@@ -44,7 +45,9 @@ Public Class BooksTests
                 For Each strRow As String In Sheets(s + 1).Split(ChrW(10))
                     Dim r As New Row()
                     For Each v As String In strRow.Split("|"c)
-                        If "#£€".Contains(v.FirstOrDefault) Then
+                        If v.StartsWith("=") Then
+                            r.Append(New Cell(New CellValue(v.Substring(1))))
+                        ElseIf "#£€".Contains(v.FirstOrDefault) Then
                             r.Append(New Cell(New CellValue(v.Substring(1))) With {.DataType = CellValues.Number, .StyleIndex = CUInt("#£€".IndexOf(v(0)))})
                         Else
                             r.Append(New Cell(New InlineString(New DocumentFormat.OpenXml.Spreadsheet.Text(v))) With {.DataType = CellValues.InlineString})
@@ -93,7 +96,7 @@ Public Class BooksTests
             "eBook Royalty", "Royalty Date|Title|ASIN|Marketplace|Royalty Type|Net Units Sold|Royalty|Currency" & vbLf &
                 D1 & "|Alpha, Book One|B0AAAAAAA1|Amazon.com|70%|#2|#5.6|USD" & vbLf &
                 D1 & "|Alpha, Book One|B0AAAAAAA1|Amazon.co.uk|70%|#1|#2|USD" & vbLf &
-                D2 & "|Beta|B0BBBBBBB2|Amazon.de|35%|#3|#6|USD",
+                D2 & "|Beta|B0BBBBBBB2|Amazon.de|35%|=3|=6|USD",
             "Paperback Royalty", "Royalty Date|Title|ASIN|Marketplace|Net Units Sold|Royalty|Currency" & vbLf & D1 & "|Alpha PB|9780000000011|Amazon.com|#1|#3.5|USD",
             "Hardback Royalty", "Royalty Date|Title|ASIN|Marketplace|Net Units Sold|Royalty|Currency" & vbLf & D2 & "|Alpha HB|9780000000028|Amazon.com|#1|#4.25|USD",
             "KENP Read", "Date|Title|ASIN|Marketplace|Kindle Edition Normalized Pages (KENP) Read" & vbLf & "#" & CDate(D1).ToOADate & "|Alpha, Book One|B0AAAAAAA1|Amazon.com|#300",

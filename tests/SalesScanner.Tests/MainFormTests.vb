@@ -153,7 +153,7 @@ Public Class MainFormTests
         Assert.Equal("3", Cell(F.ListAll, "555555", 2))
         File.WriteAllText(Smashwords, SWHeader & String.Join(vbTab, Today, "Epsilon Book", "555555", "Apple", "4", "8.00", "USD") & vbCrLf)
         File.SetLastWriteTime(Smashwords, Date.Now.AddMinutes(2))
-        File.SetLastWriteTime(Path.Combine(Import, "GoogleSalesTransactionReport_2.csv"), Date.Now.AddMinutes(2))
+        ' A newer Smashwords report alone rebuilds the lists.
         Raise(F.TimerScan, "OnTick", EventArgs.Empty)
         Assert.Equal("4", Cell(F.ListAll, "555555", 2))
 
