@@ -172,9 +172,11 @@ Partial Public Class frmMain
             ' 15th, $280 so far gives 280 / 14 = $20 a day and $140 a week.
             If m.dDate.Year = Now.Year And m.dDate.Month = Now.Month Then
                 iDays = Now.Day - 1
-                ' On the 1st no day has finished, so iDays is 0 and the division is skipped.
+                ' On the 1st no day has finished, so iDays is 0 and the averages show $0.
                 If iDays >= 1 Then
                     dTotDay = dTotMonth / iDays
+                Else
+                    dTotDay = 0
                 End If
             Else
                 ' A finished month divides by its calendar length: $300 in a 30-day month gives

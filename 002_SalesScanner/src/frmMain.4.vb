@@ -45,7 +45,7 @@ Partial Public Class frmMain
 
             If modGlobals.cSettings.sGet("Archive", False) Then
 
-                modGlobalVar.cScan.TidyRequired(modGlobals.cSettings.sGet("ArchiveFolder", Path.Combine(modGlobals.cSettings.sGet("ImportFolder", "Old Data"))))
+                modGlobalVar.cScan.TidyRequired(modGlobals.cSettings.sGet("ArchiveFolder", Path.Combine(modGlobals.cSettings.sGet("ImportFolder", ""), "Old Data")))
 
             End If
 
@@ -108,6 +108,7 @@ Partial Public Class frmMain
             ScanDaily(True)
 
         End If
+        frmSet.Dispose()
 
     End Sub
 
@@ -489,6 +490,7 @@ Partial Public Class frmMain
         ' forced scan rebuilds the figures.
         With New frmSeries(DATAPATH)
             .ShowDialog()
+            .Dispose()
         End With
 
         LoadSeries()

@@ -283,7 +283,7 @@ Public Class frmSeries
     Private Sub cmdUpdateSeries_Click(sender As Object, e As EventArgs) Handles cmdUpdateSeries.Click
         'Update text file with new title
         Dim strSeriesTitle As String = cText.RemoveAllPunctuationNEW(txtSeriesTitle.Text)
-        Dim strSeriesOldTitle As String = txtSeriesTitle.Tag.ToString
+        Dim strSeriesOldTitle As String = CStr(txtSeriesTitle.Tag)
         Dim strNewPath As String = IO.Path.Combine(SeriesFolder, strSeriesTitle & ".txt")
         Dim strOldPath As String = IO.Path.Combine(SeriesFolder, strSeriesOldTitle & ".txt")
         ' Renaming to the current name also lands here, because that file exists.
@@ -295,7 +295,7 @@ Public Class frmSeries
                 ' RenameFile takes a bare file name, not a path, so only the name part is passed.
                 My.Computer.FileSystem.RenameFile(strOldPath, cFile.FileOnly(strNewPath))
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
 
         End If

@@ -142,7 +142,9 @@ Public Class frmSettings
   End Sub
 
   Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ListView1.SelectedIndexChanged
-    DisplayCurr(ListView1.FocusedItem)
+    If Not ListView1.FocusedItem Is Nothing Then
+      DisplayCurr(ListView1.FocusedItem)
+    End If
   End Sub
   Private Sub DisplayCurr(ByVal LI As ListViewItem)
     lblCurr.Text = LI.Text
@@ -154,9 +156,9 @@ Public Class frmSettings
   End Sub
 
   Private Sub cmdUpdateCurr_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateCurr.Click
-    ' Val gives 0 for non-numeric text and stops at the first invalid character, e.g. "1.2x" gives
-    ' 1.2. The change takes effect in memory at once, and Cancel does not undo it.
-    CurrencyRates(GetCurrencyIndex(lblCurr.Text)) = Val(txtCurr.Text)
+    ' Read in the current culture, as RefillCurrList shows it; text that is not a number gives 0.
+    ' The change takes effect in memory at once, and Cancel does not undo it.
+    Double.TryParse(txtCurr.Text, CurrencyRates(GetCurrencyIndex(lblCurr.Text)))
     RefillCurrList()
   End Sub
 

@@ -14,7 +14,8 @@ Public Module modStartup
         Try
             Application.Run(New frmMain())
         Catch ex As Exception
-
+            LibLorbetoWin.Globals.modGlobals.cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
+            MsgBox(ex.Message)
         End Try
 
 

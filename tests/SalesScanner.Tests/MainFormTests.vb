@@ -64,11 +64,11 @@ Public Class MainFormTests
         Return ""
     End Function
 
-    ''' <summary>Runs Action on the dialog of type T once the next modal call has shown it.</summary>
+    ''' <summary>Runs Action on the newest dialog of type T once the next modal call has shown it.</summary>
     Private Shared Sub WhenShown(Of T As Form)(Action As Action(Of T))
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
-                                 Dim d As T = Application.OpenForms.OfType(Of T).FirstOrDefault
+                                 Dim d As T = Application.OpenForms.OfType(Of T).LastOrDefault
                                  If d IsNot Nothing AndAlso d.Visible Then
                                      tmr.Stop()
                                      Action(d)
@@ -148,8 +148,11 @@ Public Class MainFormTests
 
         File.WriteAllText(Path.Combine(Import, "GoogleSalesTransactionReport_2.csv"), Google & Today & ",Delta Book,9781000000002,1,US,4.00,USD" & vbCrLf)
         File.SetLastWriteTime(Path.Combine(Import, "GoogleSalesTransactionReport_2.csv"), Date.Now.AddMinutes(1))
+        cSettings.sSet("Archive", True)
         Raise(F.TimerScan, "OnTick", EventArgs.Empty)
         Assert.Equal("Delta Book", Cell(F.ListAll, "9781000000002", 1))
+        ' With no archive folder set, the older report goes to "Old Data" in the import folder.
+        Assert.True(File.Exists(Path.Combine(Import, "Old Data", "GoogleSalesTransactionReport_1.csv")))
         Assert.Equal("3", Cell(F.ListAll, "555555", 2))
         File.WriteAllText(Smashwords, SWHeader & String.Join(vbTab, Today, "Epsilon Book", "555555", "Apple", "4", "8.00", "USD") & vbCrLf)
         File.SetLastWriteTime(Smashwords, Date.Now.AddMinutes(2))
@@ -218,14 +221,38 @@ Public Class MainFormTests
         WhenShown(Of LibLorbetoWin.frmAbout)(Sub(d) d.Close())
         F.AboutToolStripMenuItem.PerformClick()
         F.tsbStatus.Text = ""
-        WhenShown(Of frmSettings)(Sub(d) d.cmdSave.PerformClick())
+        ' Update on a rate shown with a decimal comma keeps its fraction.
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        WhenShown(Of frmSettings)(Sub(d)
+                                      d.TabControl1.SelectedTab = d.TabPage2
+                                      Dim Row As ListViewItem = d.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "GBP")
+                                      Row.Focused = True
+                                      Row.Selected = True
+                                      d.cmdUpdateCurr.PerformClick()
+                                      Threading.Thread.CurrentThread.CurrentCulture = Culture
+                                      d.cmdSave.PerformClick()
+                                  End Sub)
         F.SettingsToolStripMenuItem.PerformClick()
         Assert.Equal("Scan complete", F.tsbStatus.Text)
+        Assert.Equal(1.5, modGlobalVar.CurrencyRates(modSubs.GetCurrencyIndex("GBP")))
     End Sub
 
     <Fact>
     Public Sub EditSeries_AddsEachBookOnceAndGroupsTheSeries()
         Start()
+        ' Update with no series selected tells that there is nothing to rename.
+        Dim Shown As String = ""
+        WhenShown(Of frmSeries)(Sub(d)
+                                    WhenShown(Of Form)(Sub(m)
+                                                           Shown = m.GetType.Name
+                                                           m.Close()
+                                                       End Sub)
+                                    d.cmdUpdateSeries.PerformClick()
+                                    d.cmdOK.PerformClick()
+                                End Sub)
+        F.EditSeriesToolStripMenuItem.PerformClick()
+        Assert.Equal("MessageBoxForm", Shown)
         Dim Series As String = Path.Combine(DataPath, "Series", "Saga.txt")
         File.WriteAllText(Series, "B0TEST0001" & vbCrLf)
         WhenShown(Of frmSeries)(Sub(d)
