@@ -1,4 +1,9 @@
+Imports LibLorbetoWin.LorbetoDialogs
+Imports System.Threading
 Imports LibSalesScanner
+Imports SalesScanner.RoyaltyCalculator
+Imports SalesScanner.BookType
+Imports System.Windows
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
