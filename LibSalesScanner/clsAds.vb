@@ -14,7 +14,7 @@ Public Class clsAds
     Private USHeader As String = "Date,Portfolio name,Currency,Campaign Name,Advertised ASIN,Impressions,Clicks,Click-Thru Rate (CTR),Cost Per Click (CPC),Spend,14 Day Total Sales ,Total Advertising Cost of Sales (ACoS) ,Total Return on Advertising Spend (RoAS),14 Day Total KENP Read (#),14 Day Total Orders (#),14 Day Total Units (#),14 Day Conversion Rate"
     Private aContent() As String
     Private strContent As String = ""
-    Private Country As String = ""
+    Private ReportCurrency As String = ""
     Private ExportFolder As String
     Private colData As New clsCollection(Of clsResult)
 
@@ -41,7 +41,7 @@ Public Class clsAds
         Dim bAllBrands As Boolean
         Const XLSX As String = ".xlsx"
         Dim aLine() As String
-        Dim aHeader() As String
+        Dim aFirstRow() As String
         Dim i As Integer
 
         ' Totals start empty on every call, so one export never includes rows from an earlier
@@ -82,8 +82,8 @@ Public Class clsAds
             ' The currency comes from the third field of the second line, with quotes stripped,
             ' and it prefixes the export name, e.g. "USD_ADSPEND.csv". The file needs at least two
             ' lines.
-            aHeader = Split(aContent(1), ",")
-            Country = Replace(aHeader(2), Chr(34), "")
+            aFirstRow = Split(aContent(1), ",")
+            ReportCurrency = Replace(aFirstRow(2), Chr(34), "")
 
             ' Index 0 is the header. Lines with 14 or fewer fields, such as a blank trailing line,
             ' are skipped.
@@ -252,7 +252,7 @@ Public Class clsAds
 
         ' Reports of the same currency and type share one output path. Each row is date,ASIN,spend
         ' rounded to 2 places (3.456 gives 3.46), and there is no header row.
-        Dim strFile As String = IO.Path.Combine(ExportFolder, Country & FileSuffix)
+        Dim strFile As String = IO.Path.Combine(ExportFolder, ReportCurrency & FileSuffix)
         Dim sb As New Text.StringBuilder
         Dim spend As String
 

@@ -783,7 +783,7 @@ Public Class clsReadData
         Dim strFileToSearch As String
 
         Dim i As Integer
-        Dim FounD As Boolean
+        Dim Found As Boolean
 
         LoadKoboData = False
         dtCheck = Now.Date
@@ -803,12 +803,12 @@ Public Class clsReadData
             strFileLoaded = cKoboFiles.FindNewestFile(strImportFolder, strFileToLoad, ".csv", Force)
             ' The date is not moved back on a hit, so the second loop starts at the month found.
             If strFileLoaded <> "" Then
-                FounD = True
+                Found = True
             Else
                 dtCheck = dtCheck.AddMonths(-1)
             End If
             i = i - 1
-        Loop Until FounD Or i <= 0
+        Loop Until Found Or i <= 0
 
         ' From here, i counts consecutive missing months instead of the remaining tries.
         i = 0

@@ -4,8 +4,8 @@ Imports LibLorbeto.Compat
 
 
 Public Class clsRestrictData
-    Public colAT As New clsCollection(Of String)
-    Public colK As New clsCollection(Of Integer)
+    Public colASINTable As New clsCollection(Of String)
+    Public colKENPCTable As New clsCollection(Of Integer)
 
     Private Sub Clear()
 
@@ -23,8 +23,8 @@ Public Class clsRestrictData
             If Me.PassesFilters(B, cFilters) = True Then
                 If (B.SaleDate.Date = SalesDate) Then
                     strASIN = TranslateToAsin(B.ASIN)
-                    ' Keyed by translated ASIN, so rows whose codes map to the same ASIN in colAT
-                    ' merge into one total.
+                    ' Keyed by translated ASIN, so rows whose codes map to the same ASIN in
+                    ' colASINTable merge into one total.
                     If colRestricted.Contains(strASIN) Then
                         cb = colRestricted.Item(strASIN)
                     Else
@@ -378,8 +378,8 @@ Public Class clsRestrictData
     ''' Codes not in the table are returned trimmed as given.
     ''' </summary>
     Public Function TranslateToAsin(SWCode As String) As String
-        If colAT.Contains(SWCode) Then
-            Return colAT.Item(SWCode).Trim
+        If colASINTable.Contains(SWCode) Then
+            Return colASINTable.Item(SWCode).Trim
         Else
             Return SWCode.Trim
         End If
@@ -389,8 +389,8 @@ Public Class clsRestrictData
     ''' Titles not in the table give 0.
     ''' </summary>
     Public Function GetKENPC(ASIN As String) As Integer
-        If colK.Contains(ASIN) Then
-            Return colK.Item(ASIN)
+        If colKENPCTable.Contains(ASIN) Then
+            Return colKENPCTable.Item(ASIN)
         Else
             Return 0
         End If
@@ -401,7 +401,7 @@ Public Class clsRestrictData
     ''' without exactly two fields are skipped. The first entry for a code wins.
     ''' </summary>
     Public Sub ReloadASINtable()
-        colAT.Clear()
+        colASINTable.Clear()
         Try
             Dim strContents As String = ""
             cFile.LoadTextFile(ASIN_TABLE_FILE, strContents)
@@ -412,8 +412,8 @@ Public Class clsRestrictData
                 If strLine.StartsWith("#") Then Continue For
                 sArray = Compat.Split(strLine, ",")
                 If sArray.Length = 2 Then
-                    If colAT.Contains(sArray(1).Trim) = False Then
-                        colAT.Add(sArray(0).Trim, sArray(1).Trim)
+                    If colASINTable.Contains(sArray(1).Trim) = False Then
+                        colASINTable.Add(sArray(0).Trim, sArray(1).Trim)
                     End If
                 End If
             Next
@@ -426,7 +426,7 @@ Public Class clsRestrictData
     ''' lines are not loaded. The first entry for an ASIN wins.
     ''' </summary>
     Public Sub ReloadKENPCtable()
-        colK.Clear()
+        colKENPCTable.Clear()
         Try
             Dim strContents As String = ""
             cFile.LoadTextFile(KENPC_TABLE_FILE, strContents)
@@ -436,8 +436,8 @@ Public Class clsRestrictData
                 If strLine.StartsWith("#") Then Continue For
                 sArray = Compat.Split(strLine, ",")
                 If sArray.Length = 2 Then
-                    If colK.Contains(sArray(0).Trim) = False Then
-                        colK.Add(CInt(sArray(1).Trim), sArray(0).Trim)
+                    If colKENPCTable.Contains(sArray(0).Trim) = False Then
+                        colKENPCTable.Add(CInt(sArray(1).Trim), sArray(0).Trim)
                     End If
                 End If
             Next

@@ -95,7 +95,7 @@ Public Class clsXLSX
                         Else
                             sData.Append(Delimiter)
                         End If
-                    Catch ax As Exception
+                    Catch ex As Exception
                     End Try
 
                 Next
@@ -105,7 +105,7 @@ Public Class clsXLSX
             Next row
             cFile.WriteAsciiForced(CSVFile, sData.ToString)
             Return True
-        Catch exxxx As Exception
+        Catch ex As Exception
             cLog.AddAction("Error reading sheet", Reflection.MethodBase.GetCurrentMethod)
             Return False
         End Try

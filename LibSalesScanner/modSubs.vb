@@ -104,30 +104,30 @@ Public Module modSubs
 
         col.Clear()
         Try
-            Dim colTMP As New clsCollection(Of String)
+            Dim colFiles As New clsCollection(Of String)
             Dim NewSet As clsSet
-            Call cFile.FillFiles(Folder, ".txt", colTMP)
+            Call cFile.FillFiles(Folder, ".txt", colFiles)
 
-            Dim colTemp As New clsCollection(Of String)
+            Dim colLines As New clsCollection(Of String)
 
 
-            For Each SetFile As String In colTMP
+            For Each SetFile As String In colFiles
                 SetFile = IO.Path.Combine(Folder, SetFile)
 
                 NewSet = New clsSet
                 NewSet.Name = cFile.FileOnly(cFile.FileWithoutExt(SetFile))
                 Dim Datain As String() = cFile.ReadUnicodeFileIntoArray(SetFile)
-                colTemp.Clear()
+                colLines.Clear()
                 For Each line In Datain
                     If line.Length > 0 And Not line.StartsWith("#") Then
-                        Call colTemp.Add(line)
+                        Call colLines.Add(line)
                     End If
                 Next
 
                 ' A file with no content lines gives an empty array.
-                ReDim NewSet.List(colTemp.Count - 1)
-                For i = 0 To colTemp.Count - 1
-                    NewSet.List(i) = colTemp.ByIndex(i + 1)
+                ReDim NewSet.List(colLines.Count - 1)
+                For i = 0 To colLines.Count - 1
+                    NewSet.List(i) = colLines.ByIndex(i + 1)
                 Next
                 Call col.Add(NewSet)
 

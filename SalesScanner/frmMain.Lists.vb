@@ -247,19 +247,19 @@ Partial Public Class frmMain
 
         Try
             Dim dtFirstSale As Date
-            Dim tsAdDays As TimeSpan
+            Dim tsSinceFirstSale As TimeSpan
             For Each itemX As ListViewItem In ListAll.Items
                 ' Tag holds the ASIN set by AddToList.
                 If cBooks.colOldest.Contains(itemX.Tag.ToString) Then
                     dtFirstSale = cBooks.colOldest(itemX.Tag.ToString)
                     itemX.SubItems.Add(CStr(dtFirstSale))
                     'Add /7wk sales rate
-                    tsAdDays = Now.Date - dtFirstSale
+                    tsSinceFirstSale = Now.Date - dtFirstSale
                     ' Skipped when the first sale is today, which would divide by zero.
-                    If tsAdDays.Days >= 1 Then
+                    If tsSinceFirstSale.Days >= 1 Then
                         ' Sub-item 4, the royalty, per day since the first sale, times 7: $700 over
                         ' 70 days gives 70 a week.
-                        Dim sngAvgWeekly As Single = CSng(ToDbl(Replace(itemX.SubItems(4).Text, "$", "")) / tsAdDays.Days) * 7
+                        Dim sngAvgWeekly As Single = CSng(ToDbl(Replace(itemX.SubItems(4).Text, "$", "")) / tsSinceFirstSale.Days) * 7
                         ' The rate column is only added above 1, so rows can end up with different
                         ' sub-item counts.
                         If sngAvgWeekly > 1 Then
@@ -424,13 +424,13 @@ Partial Public Class frmMain
 
     Private Function AddToList(ByRef List As ListView, b As clsBook, Bold As Boolean) As ListViewItem
         Dim itemX As New ListViewItem
-        Dim ectGross, ectKENP As Double
+        Dim dblGross, ectKENP As Double
         Dim pc As Integer
 
         'In case it was updated
         KENPRate = cSettings.sGet("KENPUSD", 0.0045)
 
-        ectGross = 0
+        dblGross = 0
         pc = 0
         Try
             If b.ASIN = "" Then
@@ -449,11 +449,11 @@ Partial Public Class frmMain
             Else
                 itemX.SubItems.Add("")
             End If
-            ectGross = b.TotalRoyaltyUSD + b.TotalKENPRoyalty
-            If ectGross <= 0 Then
+            dblGross = b.TotalRoyaltyUSD + b.TotalKENPRoyalty
+            If dblGross <= 0 Then
                 itemX.SubItems.Add("-")
             Else
-                itemX.SubItems.Add(Format(ectGross, "$0.00"))
+                itemX.SubItems.Add(Format(dblGross, "$0.00"))
             End If
             ' Lists whose column 1 header is "Day" always show page reads and leave out the
             ' full-reads column, so their rows have one fewer sub-item.
@@ -539,12 +539,12 @@ Partial Public Class frmMain
     ''' row. The daily-average list has no groups and no subtotals.
     ''' </summary>
     Private Sub FillListWithCollection(List As ListView, listBooks As List(Of clsBook))
-        Dim htBooks As clsCollection(Of clsBook) = New clsCollection(Of clsBook)
+        Dim colGroupTotals As clsCollection(Of clsBook) = New clsCollection(Of clsBook)
         Dim listItem As ListViewItem
         Dim group As ListViewGroup
         Dim Grand As clsBook = New clsBook
-        Dim bg As clsBook = New clsBook 'Book grand total
-        Dim AdKeyTitle As String
+        Dim bg As clsBook = New clsBook 'Series group subtotal
+        Dim SpendKey As String
         Dim strStore As String = ""
 
         ' Holding redraws and layout avoids a repaint for every row added.
@@ -565,11 +565,11 @@ Partial Public Class frmMain
                 group = GetGroup(List, b)
                 ' Subtotals are keyed by group name, so titles in the same series add into one
                 ' row.
-                If htBooks.Contains(group.Name) Then
-                    bg = htBooks(group.Name)
+                If colGroupTotals.Contains(group.Name) Then
+                    bg = colGroupTotals(group.Name)
                 Else
                     bg = New clsBook
-                    htBooks.Add(bg, group.Name, Nothing, Nothing)
+                    colGroupTotals.Add(bg, group.Name, Nothing, Nothing)
                     ' The group name becomes the first column, so the subtotal row sorts by it.
                     bg.ASIN = group.Name
                     bg.GroupName = group.Name
@@ -587,8 +587,8 @@ Partial Public Class frmMain
 
             If isDailyList Then
                 ' In a single-day list, ad spend is looked up per ASIN on ListDate.
-                AdKeyTitle = cAds.MakeSpendKeyASINDATE(b.ASIN, Format(ListDate, "yyyy-MM-dd"))
-                b.AdSpendUSD = cAds.SpendOnDayForASIN(strStore, AdKeyTitle)
+                SpendKey = cAds.MakeSpendKeyASINDATE(b.ASIN, Format(ListDate, "yyyy-MM-dd"))
+                b.AdSpendUSD = cAds.SpendOnDayForASIN(strStore, SpendKey)
                 Grand.AdSpendUSD += b.AdSpendUSD
                 If isDailyAvgList = False Then
                     bg.AdSpendUSD += b.AdSpendUSD
@@ -596,8 +596,8 @@ Partial Public Class frmMain
             ElseIf isDailyAvgList Then
                 ' In the daily-average list each row is a day, so the total spend for that row's
                 ' SaleDate is used.
-                AdKeyTitle = cAds.MakeSpendKeyDATE(b.SaleDate)
-                b.AdSpendUSD = cAds.SpendOnDayTOTAL(strStore, AdKeyTitle)
+                SpendKey = cAds.MakeSpendKeyDATE(b.SaleDate)
+                b.AdSpendUSD = cAds.SpendOnDayTOTAL(strStore, SpendKey)
                 Grand.AdSpendUSD += b.AdSpendUSD
                 If isDailyAvgList = False Then
                     bg.AdSpendUSD += b.AdSpendUSD
@@ -619,7 +619,7 @@ Partial Public Class frmMain
         Next
 
         ' Subtotal rows are added after all titles so each one holds the full sum of its group.
-        For Each t As clsBook In htBooks
+        For Each t As clsBook In colGroupTotals
             listItem = AddToList(List, t, True)
             If isDailyAvgList = False Then
                 listItem.Group = List.Groups(t.GroupName)

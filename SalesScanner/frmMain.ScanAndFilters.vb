@@ -18,14 +18,14 @@ Partial Public Class frmMain
         If Not modGlobalVar.cScan.Initialised Then
 
             Dim ImportFolder As String = modGlobals.cSettings.sGet("ImportFolder", "")
-            Dim FilePrefix As String = modGlobals.cSettings.sGet("FilePrefix", "")
+            Dim KDPPrefix As String = modGlobals.cSettings.sGet("FilePrefix", "")
             Dim SWPrefix As String = modGlobals.cSettings.sGet("SWPrefix", "salesReport-")
             Dim GooglePrefix As String = modGlobals.cSettings.sGet("GooglePrefix", "GoogleSalesTransactionReport")
             Dim CreatespacePrefix As String = modGlobals.cSettings.sGet("CreatespacePrefix", "royalty_details_")
-            ' The KDP prefix is fixed and not read from settings.
-            Dim KDPPrefix As String = "report"
+            ' The Smashwords 30-day report prefix is fixed and not read from settings.
+            Dim SW2Prefix As String = "report"
 
-            modGlobalVar.cScan.Init(ImportFolder, FilePrefix, SWPrefix, KDPPrefix, GooglePrefix, CreatespacePrefix)
+            modGlobalVar.cScan.Init(ImportFolder, KDPPrefix, SWPrefix, SW2Prefix, GooglePrefix, CreatespacePrefix)
 
         End If
 
@@ -184,7 +184,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ListToday_DoubleClick(sender As Object, e As EventArgs) Handles ListCommon.DoubleClick
+    Private Sub ListCommon_DoubleClick(sender As Object, e As EventArgs) Handles ListCommon.DoubleClick
 
         ' Opens the focused row's store page, as View on US does.
         OpenStorePage(OpenOnAmazoncomToolStripMenuItem, "www.amazon.com")
@@ -345,7 +345,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub ListToday_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListCommon.SelectedIndexChanged
+    Private Sub ListCommon_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListCommon.SelectedIndexChanged
 
 
         If ListCommon.FocusedItem Is Nothing Then
@@ -356,9 +356,9 @@ Partial Public Class frmMain
 
             Try
 
-                Dim ASIN As ListViewItem = ListCommon.FocusedItem
+                Dim Row As ListViewItem = ListCommon.FocusedItem
 
-                Dim SpendKey As String = modGlobalVar.cAds.MakeSpendKeyASINDATE(ASIN.Text, Format(ListDate, "yyyy-MM-dd"))
+                Dim SpendKey As String = modGlobalVar.cAds.MakeSpendKeyASINDATE(Row.Text, Format(ListDate, "yyyy-MM-dd"))
                 Dim SpendSite As String = ""
 
                 If modGlobalVar.cAds.SpendOnDayForASIN(SpendSite, SpendKey) > 0 Then
@@ -375,11 +375,11 @@ Partial Public Class frmMain
                 ' reads below do not hit a null reference.
                 Dim book1 As New LibSalesScanner.clsBook
 
-                For books As Integer = 0 To colASINs.Count - 1
+                For i As Integer = 0 To colASINs.Count - 1
 
-                    If colASINs(books).ASIN = ASIN.Text Then
+                    If colASINs(i).ASIN = Row.Text Then
 
-                        book1 = colASINs(books)
+                        book1 = colASINs(i)
                         Exit For
 
                     End If
@@ -546,21 +546,21 @@ Partial Public Class frmMain
             ' Pages not listed here leave the clipboard untouched.
             Exit Sub
         End If
-        Dim header As String = ""
+        Dim strLine As String = ""
         Clipboard.Clear()
         If list IsNot Nothing Then
-            header = ""
+            strLine = ""
             ' Output is tab-separated with a trailing tab on every row, header row first.
             For Each col As ColumnHeader In list.Columns
-                header = header & col.Text & Chr(9)
+                strLine = strLine & col.Text & Chr(9)
             Next
-            txt.AppendLine(header)
+            txt.AppendLine(strLine)
             For Each itm As ListViewItem In list.Items
-                header = ""
+                strLine = ""
                 For Each sub1 As ListViewItem.ListViewSubItem In itm.SubItems
-                    header = header & sub1.Text & Chr(9)
+                    strLine = strLine & sub1.Text & Chr(9)
                 Next
-                txt.AppendLine(header)
+                txt.AppendLine(strLine)
             Next
             Clipboard.SetText(txt.ToString)
         End If
@@ -686,7 +686,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub ListDailySales_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListDailyAverage.SelectedIndexChanged
+    Private Sub ListDailyAverage_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListDailyAverage.SelectedIndexChanged
 
     End Sub
 End Class

@@ -95,7 +95,7 @@ Public Class frmSeries
 
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles cmdAddToSeries.Click
+    Private Sub cmdAddToSeries_Click(sender As Object, e As EventArgs) Handles cmdAddToSeries.Click
         'Series selected (must be only one)
         If lstSeries.SelectedItems.Count <> 1 Then
             MsgBox("Please select one series from the list")
@@ -143,7 +143,7 @@ Public Class frmSeries
 
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles cmdDeleteSeries.Click
+    Private Sub cmdDeleteSeries_Click(sender As Object, e As EventArgs) Handles cmdDeleteSeries.Click
         ' Every selected series is deleted, since lstSeries allows multiple selection.
         If MsgBox("Delete the selected series?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Dim strFilePath As String
@@ -273,7 +273,7 @@ Public Class frmSeries
         Call FillSeriesList(lstSeries.SelectedIndex)
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
+    Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
         ' Hide keeps this form instance alive rather than disposing it. The result ends the modal
         ' loop first, as frmSettings does, so the main window is enabled again under Mono too.
         Me.DialogResult = DialogResult.OK

@@ -127,7 +127,7 @@ Public Class frmSettings
 
   End Sub
 
-  Private Sub Label7_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblCurr.Click
+  Private Sub lblCurr_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblCurr.Click
     OpenCurrSearch(CType(sender, Label).Text)
   End Sub
 
@@ -149,10 +149,6 @@ Public Class frmSettings
   Private Sub DisplayCurr(ByVal LI As ListViewItem)
     lblCurr.Text = LI.Text
     txtCurr.Text = LI.SubItems(1).Text
-  End Sub
-
-  Private Sub lblCurr_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblCurr.Click
-
   End Sub
 
   Private Sub cmdUpdateCurr_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdUpdateCurr.Click
