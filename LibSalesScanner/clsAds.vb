@@ -111,7 +111,6 @@ Public Class clsAds
     Private Sub Summarise(Currentline() As String)
 
         Dim strReportedDate As String
-        Dim ma As String = Replace(Currentline(0), Chr(34), "")
 
         Dim strImpressions As String
         Dim strClicks As String
@@ -177,7 +176,6 @@ Public Class clsAds
     Private Sub SummariseBrand(Currentline() As String)
 
         Dim strReportedDate As String
-        Dim ma As String = Replace(Currentline(0), Chr(34), "")
 
         Dim strImpressions As String
         Dim strClicks As String

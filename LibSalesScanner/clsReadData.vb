@@ -678,7 +678,6 @@ Public Class clsReadData
 
         LoadGoogleDataNew = False
 
-        Dim dt As Date = Now.Date
         Dim RetStr As String = ""
 
         Dim colFiles As New clsCollection(Of String)
@@ -855,7 +854,6 @@ Public Class clsReadData
         Dim strFileLoaded As String
 
         LoadManualData = False
-        Dim dtCheck As Date = Now.Date
         Dim strFilePrefix As String = "ManualSales_"
 
 

@@ -84,7 +84,7 @@ Public Class clsXLS
                         ' An empty cell still writes a separator, so later columns keep their
                         ' position.
                         If vValue Is Nothing Then
-                            sData.Append(";")
+                            sData.Append(Delimiter)
                         Else
                             ' The value must convert to Double here; if it does not, the exception
                             ' ends the export with False, and sheets already written stay on disk.
@@ -93,7 +93,7 @@ Public Class clsXLS
                             ElseIf strFormat.Contains("€") Then
                                 vValue = RoyaltyInUSD("EUR", vValue)
                             End If
-                            sData.Append(vValue.ToString & ";")
+                            sData.Append(vValue.ToString & Delimiter)
 
 
                         End If

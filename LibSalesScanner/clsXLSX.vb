@@ -62,7 +62,7 @@ Public Class clsXLSX
         Dim sData As New System.Text.StringBuilder
         ' Only cells stored in the XML are visited. Cells absent from the file write no separator,
         ' so CSV columns follow stored cells rather than cell references.
-        Dim rows As IEnumerable(Of Row) = DirectCast(DirectCast(SS.WorkbookPart.GetPartById(sheet.Id.Value), WorksheetPart).Worksheet.GetFirstChild(Of SheetData)(), SheetData).Descendants(Of Row)()
+        Dim rows As IEnumerable(Of Row) = DirectCast(SS.WorkbookPart.GetPartById(sheet.Id.Value), WorksheetPart).Worksheet.GetFirstChild(Of SheetData)().Descendants(Of Row)()
         Dim strCellValue As String
         Try
             For Each row In rows
@@ -89,7 +89,7 @@ Public Class clsXLSX
                             If strCellValue.Contains(",") Then
                                 strCellValue = cText.AddDoubleQuotes(strCellValue)
                             End If
-                            sData.Append(strCellValue.ToString & Delimiter)
+                            sData.Append(strCellValue & Delimiter)
 
 
                         Else

@@ -424,7 +424,7 @@ Partial Public Class frmMain
 
     Private Function AddToList(ByRef List As ListView, b As clsBook, Bold As Boolean) As ListViewItem
         Dim itemX As New ListViewItem
-        Dim dblGross, ectKENP As Double
+        Dim dblGross As Double
         Dim pc As Integer
 
         'In case it was updated

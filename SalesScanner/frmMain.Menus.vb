@@ -37,8 +37,6 @@ Partial Public Class frmMain
 
     Private Sub OpenStorePage(sender As Object, StoreURL As String)
         Try
-            Dim otsi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
-
             If IsNothing(CurrentList) OrElse IsNothing(CurrentList.FocusedItem) Then
                 Exit Sub
             End If

@@ -287,8 +287,6 @@ Partial Public Class frmMain
 
         If SuppressUpdate = False Then
 
-            Dim kenpRate As Double = modGlobals.cSettings.sGet("KENPRATE", 0.0045)
-
             Call Refill()
 
         End If
@@ -467,8 +465,6 @@ Partial Public Class frmMain
 
         Try
 
-            Dim menu As ToolStripMenuItem = sender
-
             ' Nothing is copied when there is no current list or no focused row.
             If IsNothing(CurrentList) OrElse IsNothing(CurrentList.FocusedItem) Then
 
@@ -552,13 +548,13 @@ Partial Public Class frmMain
             strLine = ""
             ' Output is tab-separated with a trailing tab on every row, header row first.
             For Each col As ColumnHeader In list.Columns
-                strLine = strLine & col.Text & Chr(9)
+                strLine = strLine & col.Text & vbTab
             Next
             txt.AppendLine(strLine)
             For Each itm As ListViewItem In list.Items
                 strLine = ""
                 For Each sub1 As ListViewItem.ListViewSubItem In itm.SubItems
-                    strLine = strLine & sub1.Text & Chr(9)
+                    strLine = strLine & sub1.Text & vbTab
                 Next
                 txt.AppendLine(strLine)
             Next

@@ -60,8 +60,6 @@ Partial Public Class frmMain
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Dim cSFolders As New LibLorbetoWin.clsSpecialFolders
-
         ' Get User Data path from INI file
         DATAPATH = cSettingsW.AutoSettingsFolder("SalesScanner.ini")
         ' The data folder has to exist before InitSalesScanner and the settings load below use it.

@@ -1,4 +1,4 @@
-' Stand-in for the maker's LibLorbeto library (LibLorbetoWin part): cSubs, cDelay, App, clsListViewSort and clsSpecialFolders.
+' Stand-in for the maker's LibLorbeto library (LibLorbetoWin part): cSubs, cDelay, App and clsListViewSort.
 Imports System.Globalization
 Imports System.Reflection
 
@@ -58,9 +58,6 @@ Namespace LibLorbetoWin
       s = s.Replace("$", "").Replace("%", "").Replace(NumberFormatInfo.CurrentInfo.NumberGroupSeparator, "").Trim()
       Return s <> "" AndAlso Double.TryParse(s, NumberStyles.Float, CultureInfo.CurrentCulture, n)
     End Function
-  End Class
-
-  Public Class clsSpecialFolders
   End Class
 
 End Namespace
