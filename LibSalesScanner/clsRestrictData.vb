@@ -273,29 +273,29 @@ Public Class clsRestrictData
         ' give 10.
         Dim iAverageDays As Integer = 7
         Dim dAverage As Double = 0.0
-        Dim dpersal As Double = 0.0
+        Dim dPageReads As Double = 0.0
         For n As Integer = 0 To colReturn.Count - 1
             dAverage = 0.0
-            dpersal = 0.0
+            dPageReads = 0.0
             For x As Integer = 0 To iAverageDays - 1
                 If n + x < colReturn.Count Then
                     B2 = colReturn.Item(n + x)
                     ' Royalty average counts both sales and KU royalties. Page reads are averaged
                     ' separately.
                     dAverage += B2.TotalRoyaltyUSD + B2.TotalKENPRoyalty
-                    dpersal += B2.TotalPagereads
+                    dPageReads += B2.TotalPagereads
                 Else
                     iAverageDays -= 1
                 End If
             Next
             If iAverageDays > 0 Then
                 dAverage /= iAverageDays
-                dpersal /= iAverageDays
+                dPageReads /= iAverageDays
             End If
             B2 = colReturn.Item(n)
             B2.SevenDayAvg = dAverage
             ' CInt rounds to the nearest whole page read, ties to even.
-            B2.SevenDayKENPAvg = CInt(dpersal)
+            B2.SevenDayKENPAvg = CInt(dPageReads)
         Next
         Return colReturn
     End Function
